@@ -355,7 +355,7 @@ Public Class Form1
             Try
                 dataAdapter.Fill(dataTabulka)
             Catch ex As Exception
-                MsgBox("Nepodařilo se odstranit tabulku Uzivatele!" & vbCrLf & ex.ToString)
+                MsgBox("Nepodařilo se odstranit tabulku TiskPrukazuMRS!" & vbCrLf & ex.ToString)
             End Try
         Catch ex As Exception
 
@@ -385,7 +385,7 @@ Public Class Form1
         Try
             dataAdapter.Fill(dataTabulka)
         Catch ex As Exception
-            MsgBox("Nepodařilo se vytvořit tabulku Uzivatele!" & vbCrLf & ex.ToString)
+            MsgBox("Nepodařilo se vytvořit tabulku TiskPrukazuMRS!" & vbCrLf & ex.ToString)
         End Try
 
         dataAdapter = New OleDbDataAdapter("SELECT * FROM TiskPrukazuMRS", Spojeni)
