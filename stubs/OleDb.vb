@@ -44,13 +44,12 @@ Namespace Global.System.Data.OleDb
         ''' </summary>
         Public Sub Fill(cil As DataTable)
             Dim data = DAO.SouborDatabaze.Nacti(spojeni.Soubor)
-            Dim vyber = Regex.Match(prikaz, "^SELECT \* FROM (\w+)$", RegexOptions.IgnoreCase)
-            If Not vyber.Success Then
+            If VybranaTabulka() = "" Then
                 Proved(data)
                 DAO.SouborDatabaze.Uloz(data, spojeni.Soubor)
                 Return
             End If
-            Dim zdroj = Tabulka(data, vyber.Groups(1).Value)
+            Dim zdroj = Tabulka(data, VybranaTabulka())
             For Each sloupec As DataColumn In zdroj.Columns
                 cil.Columns.Add(sloupec.ColumnName, sloupec.DataType)
             Next
@@ -72,7 +71,7 @@ Namespace Global.System.Data.OleDb
             If pridane.Length = 0 Then Return
             If Not MaPrikazVlozeni Then Throw New InvalidOperationException("Update requires a valid InsertCommand when passed DataRow collection with new rows.")
             Dim soubor = DAO.SouborDatabaze.Nacti(spojeni.Soubor)
-            Dim cil = Tabulka(soubor, Regex.Match(prikaz, "^SELECT \* FROM (\w+)$", RegexOptions.IgnoreCase).Groups(1).Value)
+            Dim cil = Tabulka(soubor, VybranaTabulka())
             For Each radek In pridane
                 Dim novy = cil.NewRow()
                 For Each sloupec As DataColumn In cil.Columns
@@ -86,6 +85,13 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Dispose()
         End Sub
+
+        ''' <summary>
+        ''' The table of the adapter's "SELECT * FROM t"; empty for any other statement.
+        ''' </summary>
+        Private Function VybranaTabulka() As String
+            Return Regex.Match(prikaz, "^SELECT \* FROM (\w+)$", RegexOptions.IgnoreCase).Groups(1).Value
+        End Function
 
         Private Shared Function Tabulka(data As DataSet, jmeno As String) As DataTable
             If Not data.Tables.Contains(jmeno) Then Throw New InvalidOperationException("Table not found: " & jmeno)
