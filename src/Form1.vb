@@ -210,6 +210,7 @@ Public Class Form1
                 dataAdapter.Fill(dataTabulka)
             Catch ex As Exception
                 MsgBox("Nepodařilo se vytvořit tabulku Uzivatele!" & vbCrLf & ex.ToString)
+                Exit Sub
             End Try
         End Try
         'Vytvoření objektu pro manipulaci s databázemi
@@ -341,8 +342,8 @@ Public Class Form1
         Try
             ' A missing table makes the SELECT throw, and the empty Catch lets creation go ahead.
             ' An existing table with rows is kept. An existing empty table is dropped and
-            ' recreated. If the drop fails, the CREATE below fails too, and the default row still
-            ' goes into the old table.
+            ' recreated. If the drop fails, the CREATE below fails too, and no default row is
+            ' written.
             dataAdapter.Fill(dataTabulka)
             If dataTabulka.Rows.Count > 0 Then
                 MsgBox("Vaše databáze již tabulku TiskPrukazuMRS obsahuje! Nebude tedy doplněna!")
@@ -386,6 +387,7 @@ Public Class Form1
             dataAdapter.Fill(dataTabulka)
         Catch ex As Exception
             MsgBox("Nepodařilo se vytvořit tabulku TiskPrukazuMRS!" & vbCrLf & ex.ToString)
+            Exit Sub
         End Try
 
         dataAdapter = New OleDbDataAdapter("SELECT * FROM TiskPrukazuMRS", Spojeni)

@@ -52,6 +52,15 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub ChybejiciDatabaze_KazdyKrokOhlasiChybuAProgramSkonci()
+        Using program As New BeziciProgram()
+            File.Delete(program.Databaze)
+            ' Uzivatele, Pripojeni, TiskPrukazuMRS and the Cas* columns each report a failure, then Hotovo.
+            Assert.Equal(5, program.Aktualizuj("Yes"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Otazky_DvakratNeNechaDatabaziNeAnoPokracuje()
         Using program As New BeziciProgram()
             Dim puvodni = File.ReadAllBytes(program.Databaze)
