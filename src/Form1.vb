@@ -219,27 +219,32 @@ Public Class Form1
         db = engine.OpenDatabase(AdresaDatabaze)
         administrace_str = ""
         'Nastavíme typ pla (ano/ne - check box)
-        polozkaTypu = db.TableDefs("Uzivatele").Fields("P1")
-        ' Properties.Append raises an error for a property name the field already has, and nothing
-        ' here catches it. The fields P1 to P5 must therefore not carry these properties yet.
-        db.TableDefs("Uzivatele").Fields("P1").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
-        db.TableDefs("Uzivatele").Fields("P1").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+        Try
+            polozkaTypu = db.TableDefs("Uzivatele").Fields("P1")
+            ' Properties.Append raises an error for a property name the field already has, as after
+            ' an earlier run whose admin insert failed. The error is shown, and the database is still
+            ' closed.
+            db.TableDefs("Uzivatele").Fields("P1").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
+            db.TableDefs("Uzivatele").Fields("P1").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
 
-        polozkaTypu = db.TableDefs("Uzivatele").Fields("P2")
-        db.TableDefs("Uzivatele").Fields("P2").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
-        db.TableDefs("Uzivatele").Fields("P2").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+            polozkaTypu = db.TableDefs("Uzivatele").Fields("P2")
+            db.TableDefs("Uzivatele").Fields("P2").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
+            db.TableDefs("Uzivatele").Fields("P2").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
 
-        polozkaTypu = db.TableDefs("Uzivatele").Fields("P3")
-        db.TableDefs("Uzivatele").Fields("P3").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
-        db.TableDefs("Uzivatele").Fields("P3").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+            polozkaTypu = db.TableDefs("Uzivatele").Fields("P3")
+            db.TableDefs("Uzivatele").Fields("P3").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
+            db.TableDefs("Uzivatele").Fields("P3").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
 
-        polozkaTypu = db.TableDefs("Uzivatele").Fields("P4")
-        db.TableDefs("Uzivatele").Fields("P4").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
-        db.TableDefs("Uzivatele").Fields("P4").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+            polozkaTypu = db.TableDefs("Uzivatele").Fields("P4")
+            db.TableDefs("Uzivatele").Fields("P4").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
+            db.TableDefs("Uzivatele").Fields("P4").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
 
-        polozkaTypu = db.TableDefs("Uzivatele").Fields("P5")
-        db.TableDefs("Uzivatele").Fields("P5").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
-        db.TableDefs("Uzivatele").Fields("P5").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+            polozkaTypu = db.TableDefs("Uzivatele").Fields("P5")
+            db.TableDefs("Uzivatele").Fields("P5").Properties.Append(polozkaTypu.CreateProperty("DisplayControl", DAO.DataTypeEnum.dbInteger, 106))
+            db.TableDefs("Uzivatele").Fields("P5").Properties.Append(polozkaTypu.CreateProperty("Format", DAO.DataTypeEnum.dbText, "Yes/No"))
+        Catch ex As Exception
+            MsgBox("Nepodařilo se nastavit pole P1 až P5 tabulky Uzivatele!" & vbCrLf & ex.ToString)
+        End Try
         ' The DAO database is closed and released before ADO.NET reads the table again for the
         ' insert.
         db.Close()
