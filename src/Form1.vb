@@ -163,7 +163,6 @@ Public Class Form1
     ''' </summary>
     Private Sub Uzivatele()
         Dim polozkaTypu As DAO.Field
-        Dim administrace_str As String
         Dim engine As DAO.DBEngine
         Dim db As DAO.Database
 
@@ -217,7 +216,6 @@ Public Class Form1
         engine = New DAO.DBEngine
         'Otevření databáze
         db = engine.OpenDatabase(AdresaDatabaze)
-        administrace_str = ""
         'Nastavíme typ pla (ano/ne - check box)
         Try
             polozkaTypu = db.TableDefs("Uzivatele").Fields("P1")
@@ -427,7 +425,6 @@ Public Class Form1
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        AdresaDatabaze = "F:\Data15.mdb"
         ' The last 24 characters of the executable path are cut off and Data15.mdb is appended, so
         ' the database must sit beside the program and the cut-off tail must be exactly 24
         ' characters long. For example, "C:\Ryby\" followed by a 24-character tail gives
