@@ -171,7 +171,7 @@ Public Class Form1
         Dim dataset As DataSet
 
         Dim dataTabulka As DataTable
-        Dim customerCommandBuilder As OleDbCommandBuilder
+        Dim commandBuilder As OleDbCommandBuilder
         Dim dataRow As DataRow
 
         Dim retezSql As String
@@ -256,7 +256,7 @@ Public Class Form1
         dataAdapter.Fill(dataset, "Uzivatele")
         ' The command builder supplies the INSERT command that Update uses. It has to be attached
         ' to the adapter before Update is called.
-        customerCommandBuilder = New OleDbCommandBuilder(dataAdapter)
+        commandBuilder = New OleDbCommandBuilder(dataAdapter)
 
         ' The default administrator gets Heslo 0, the same as the column default. Only P1 is
         ' granted.
@@ -329,7 +329,7 @@ Public Class Form1
         Dim dataset As DataSet
 
         Dim dataTabulka As DataTable
-        Dim customerCommandBuilder As OleDbCommandBuilder
+        Dim commandBuilder As OleDbCommandBuilder
         Dim dataRow As DataRow
 
         Dim retezSql As String
@@ -396,7 +396,7 @@ Public Class Form1
         dataAdapter = New OleDbDataAdapter("SELECT * FROM TiskPrukazuMRS", Spojeni)
         dataset = New DataSet()
         dataAdapter.Fill(dataset, "TiskPrukazuMRS")
-        customerCommandBuilder = New OleDbCommandBuilder(dataAdapter)
+        commandBuilder = New OleDbCommandBuilder(dataAdapter)
 
         dataRow = dataset.Tables("TiskPrukazuMRS").NewRow()
         ' The layout is stored as X/Y pairs. CisloMO and CisloLegitimace share Y 850, and
