@@ -216,7 +216,7 @@ Public Class Form1
         engine = New DAO.DBEngine
         'Otevření databáze
         db = engine.OpenDatabase(AdresaDatabaze)
-        'Nastavíme typ pla (ano/ne - check box)
+        'Nastavíme typ pole (ano/ne - check box)
         Try
             polozkaTypu = db.TableDefs("Uzivatele").Fields("P1")
             ' Properties.Append raises an error for a property name the field already has, as after
